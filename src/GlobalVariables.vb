@@ -13,7 +13,7 @@ Public Module GlobalVariables
         Set(value As Dictionary(Of String, Object))
             ' Dictionary equality is by reference, so only assigning a different instance raises
             ' the event; editing the current dictionary in place notifies nobody.
-            If SetIfChanged(Of Dictionary(Of String, Object))(value, _gb_Config) Then
+            If SetIfChanged(value, _gb_Config) Then
                 RaiseEvent PropertyChanged("gb_Config", value)
             End If
         End Set

@@ -20,12 +20,12 @@ Public Module GlobalVariables
     End Property
 
     ''' <summary>
-    ''' newValue is the backing field, overwritten by reference only when the two values differ.
+    ''' backingField is overwritten by reference only when the two values differ.
     ''' </summary>
-    Friend Function SetIfChanged(Of T)(value As T, ByRef newValue As T) As Boolean
+    Friend Function SetIfChanged(Of T)(value As T, ByRef backingField As T) As Boolean
         Dim changed As Boolean
-        If Not Object.Equals(value, newValue) Then
-            newValue = value
+        If Not Object.Equals(value, backingField) Then
+            backingField = value
             changed = True
         Else
             changed = False
